@@ -65,7 +65,7 @@ Public Class Service
     
     ''' <summary>
     ''' Reads the endpoint from application settings and decides whether default Windows
-    ''' credentials are switched on automatically; the two fields below must end in a consistent
+    ''' credentials are switched on automatically; the Url and the flag must end in a consistent
     ''' state before any call is made.
     ''' </summary>
     Public Sub New()
@@ -127,7 +127,7 @@ Public Class Service
         End Get
         Set
             MyBase.UseDefaultCredentials = value
-            ' Once True this flag is never cleared by shown code, so a caller's choice holds
+            ' Once True this flag is never cleared again, so a caller's choice holds
             ' for the object's lifetime.
             Me.useDefaultCredentialsSetExplicitly = true
         End Set
