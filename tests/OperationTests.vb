@@ -6,7 +6,7 @@ Public Class LicenceServerFixture
     
     Public Sub New()
         Dim listener As System.Net.HttpListener = New System.Net.HttpListener()
-        listener.Prefixes.Add("http://localhost:8080/")
+        listener.Prefixes.Add(New System.Uri(New RegConnector.RegLicenses.Service().Url).GetLeftPart(System.UriPartial.Authority) & "/")
         listener.Start()
         Dim server As System.Threading.Thread = New System.Threading.Thread(Sub() LicenceServer.Program.Serve(listener))
         server.IsBackground = true
